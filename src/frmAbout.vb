@@ -1,7 +1,7 @@
 Public Class frmAbout
 
     Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        lblAbout.Text = Application.ProductName & vbCrLf & "Version " & Application.ProductVersion
+        lblAbout.Text = Application.ProductName & vbCrLf & "Version " & My.Application.Info.Version.ToString
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click

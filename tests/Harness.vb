@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports System.Runtime.Remoting.Messaging
-
 ' Opens frmSysaTor as the program does, over a new zalvotia.sdf and no trial marks;
 ' answers the dialogs that it opens and records the URLs that it hands to the player ie1.
 Friend Module Harness

@@ -131,7 +131,7 @@ Public Class JobTests
     Public Sub DeleteUserChannel_AsksFirst_MenuNeedsASelection()
         Sql("INSERT INTO userchannels (ChannelName, ChannelURL) VALUES ('Alpha', 'http://a.example/'), ('Beta', 'http://b.example/')")
         Dim form As frmSysaTor = Start()
-        Dim popup As Reflection.MethodInfo = GetType(Menu).Assembly.GetType("System.Windows.Forms.ContextMenu").GetMethod("OnPopup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim popup As MethodInfo = GetType(ContextMenu).GetMethod("OnPopup", BindingFlags.NonPublic Or BindingFlags.Instance)
         form.TabControl1.SelectedIndex = 2
         form.Tree3.SelectedNode = Nothing
         popup.Invoke(form.cnmnuUserChannels, {EventArgs.Empty})
