@@ -524,6 +524,8 @@ ReRan:
         Dim encode As System.Text.Encoding = System.Text.Encoding.GetEncoding("utf-8")
         Dim reader As New System.IO.StreamReader(dataStream, encode)
         BigStr = reader.ReadToEnd()
+        reader.Close()
+        response.Close()
         Dim BigStrArr() As String
         BigStrArr = Split(BigStr, "<br>")
 
@@ -554,99 +556,95 @@ ReRan:
         sqlcmd.Connection = sqlcon
 
 
-        For i = 0 To BigStrArr.Length - 1
-            InStr = BigStrArr(i)
-            If InStr = "Countries" Then
-                j = i + 1
+        sqlcon.Open()
+        Dim sqltrans As SqlServerCe.SqlCeTransaction = sqlcon.BeginTransaction()
+        Try
+            For i = 0 To BigStrArr.Length - 1
+                InStr = BigStrArr(i)
+                If InStr = "Countries" Then
+                    j = i + 1
 
-                sqlcon.Open()
-                sqlcmd = New SqlServerCe.SqlCeCommand("DELETE FROM Countries", sqlcon)
-                sqlcmd.ExecuteNonQuery()
-                sqlcon.Close()
-
-                While ReadTV <> "Tv"
-                    ReadTV = BigStrArr(j)
-                    If ReadTV = "Tv" Then
-                        Exit While
-                    End If
-                    StrArr = Split(ReadTV, ";")
-                    sqlcon.Open()
-                    sqlcmd = New SqlServerCe.SqlCeCommand("INSERT INTO Countries (CountryID, CountryName) VALUES (@CountryID, @CountryName)", sqlcon)
-                    sqlcmd.Parameters.AddWithValue("@CountryID", StrArr(0))
-                    sqlcmd.Parameters.AddWithValue("@CountryName", StrArr(1))
+                    sqlcmd = New SqlServerCe.SqlCeCommand("DELETE FROM Countries", sqlcon, sqltrans)
                     sqlcmd.ExecuteNonQuery()
-                    sqlcon.Close()
 
-                    j = j + 1
+                    While ReadTV <> "Tv"
+                        ReadTV = BigStrArr(j)
+                        If ReadTV = "Tv" Then
+                            Exit While
+                        End If
+                        StrArr = Split(ReadTV, ";")
+                        sqlcmd = New SqlServerCe.SqlCeCommand("INSERT INTO Countries (CountryID, CountryName) VALUES (@CountryID, @CountryName)", sqlcon, sqltrans)
+                        sqlcmd.Parameters.AddWithValue("@CountryID", StrArr(0))
+                        sqlcmd.Parameters.AddWithValue("@CountryName", StrArr(1))
+                        sqlcmd.ExecuteNonQuery()
 
-                End While
+                        j = j + 1
 
-                i = j - 1
-            End If
-            If InStr = "Tv" Then
-                j = i + 1
+                    End While
 
-                sqlcon.Open()
-                sqlcmd = New SqlServerCe.SqlCeCommand("DELETE FROM tv", sqlcon)
-                sqlcmd.ExecuteNonQuery()
-                sqlcon.Close()
+                    i = j - 1
+                End If
+                If InStr = "Tv" Then
+                    j = i + 1
 
-                While ReadTV <> "Radio"
-
-                    ReadTV = BigStrArr(j)
-                    If ReadTV = "Radio" Then
-                        Exit While
-                    End If
-                    StrArr = Split(ReadTV, ";")
-                    StrArr(3) = Replace(StrArr(3), "mms://", "http://")
-                    sqlcon.Open()
-                    sqlcmd = New SqlServerCe.SqlCeCommand("INSERT INTO tv (TvID, CountryID, TvName, TvURL) VALUES (@TvID, @CountryID, @TvName, @TvURL)", sqlcon)
-                    sqlcmd.Parameters.AddWithValue("@TvID", StrArr(0))
-                    sqlcmd.Parameters.AddWithValue("@CountryID", StrArr(1))
-                    sqlcmd.Parameters.AddWithValue("@TvName", StrArr(2))
-                    sqlcmd.Parameters.AddWithValue("@TvURL", StrArr(3))
+                    sqlcmd = New SqlServerCe.SqlCeCommand("DELETE FROM tv", sqlcon, sqltrans)
                     sqlcmd.ExecuteNonQuery()
-                    sqlcon.Close()
-                    j = j + 1
 
-                End While
+                    While ReadTV <> "Radio"
 
-                i = j - 1
-            End If
-            If InStr = "Radio" Then
-                j = i + 1
+                        ReadTV = BigStrArr(j)
+                        If ReadTV = "Radio" Then
+                            Exit While
+                        End If
+                        StrArr = Split(ReadTV, ";")
+                        StrArr(3) = Replace(StrArr(3), "mms://", "http://")
+                        sqlcmd = New SqlServerCe.SqlCeCommand("INSERT INTO tv (TvID, CountryID, TvName, TvURL) VALUES (@TvID, @CountryID, @TvName, @TvURL)", sqlcon, sqltrans)
+                        sqlcmd.Parameters.AddWithValue("@TvID", StrArr(0))
+                        sqlcmd.Parameters.AddWithValue("@CountryID", StrArr(1))
+                        sqlcmd.Parameters.AddWithValue("@TvName", StrArr(2))
+                        sqlcmd.Parameters.AddWithValue("@TvURL", StrArr(3))
+                        sqlcmd.ExecuteNonQuery()
+                        j = j + 1
 
-                sqlcon.Open()
-                sqlcmd = New SqlServerCe.SqlCeCommand("DELETE FROM radio", sqlcon)
-                sqlcmd.ExecuteNonQuery()
-                sqlcon.Close()
+                    End While
 
-                While ReadTV <> "End"
+                    i = j - 1
+                End If
+                If InStr = "Radio" Then
+                    j = i + 1
 
-                    ReadTV = BigStrArr(j)
-                    If ReadTV = "End" Then
-                        Exit While
-                    End If
-                    StrArr = Split(ReadTV, ";")
-                    sqlcon.Open()
-
-                    sqlcmd = New SqlServerCe.SqlCeCommand("INSERT INTO radio (RadioID, CountryID, RadioName, RadioURL) VALUES (@RadioID, @CountryID, @RadioName, @RadioURL)", sqlcon)
-                    sqlcmd.Parameters.AddWithValue("@RadioID", StrArr(0))
-                    sqlcmd.Parameters.AddWithValue("@CountryID", StrArr(1))
-                    sqlcmd.Parameters.AddWithValue("@RadioName", StrArr(2))
-                    sqlcmd.Parameters.AddWithValue("@RadioURL", StrArr(3))
-
+                    sqlcmd = New SqlServerCe.SqlCeCommand("DELETE FROM radio", sqlcon, sqltrans)
                     sqlcmd.ExecuteNonQuery()
-                    sqlcon.Close()
-                    j = j + 1
 
-                End While
+                    While ReadTV <> "End"
 
-                i = j - 1
-            End If
+                        ReadTV = BigStrArr(j)
+                        If ReadTV = "End" Then
+                            Exit While
+                        End If
+                        StrArr = Split(ReadTV, ";")
+
+                        sqlcmd = New SqlServerCe.SqlCeCommand("INSERT INTO radio (RadioID, CountryID, RadioName, RadioURL) VALUES (@RadioID, @CountryID, @RadioName, @RadioURL)", sqlcon, sqltrans)
+                        sqlcmd.Parameters.AddWithValue("@RadioID", StrArr(0))
+                        sqlcmd.Parameters.AddWithValue("@CountryID", StrArr(1))
+                        sqlcmd.Parameters.AddWithValue("@RadioName", StrArr(2))
+                        sqlcmd.Parameters.AddWithValue("@RadioURL", StrArr(3))
+
+                        sqlcmd.ExecuteNonQuery()
+                        j = j + 1
+
+                    End While
+
+                    i = j - 1
+                End If
 
 
-        Next
+            Next
+            sqltrans.Commit()
+        Finally
+            ' Close rolls back what was not committed, so a broken list leaves the old one
+            sqlcon.Close()
+        End Try
 
 
     End Sub
@@ -732,12 +730,12 @@ ReRan:
 
     Private Sub mnuHide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHide.Click
         Try
-            HideSelectedTv()
+            If TabControl1.SelectedTab Is tv Then HideSelectedTv()
         Catch ex As Exception
 
         End Try
         Try
-            HideSelectedRadio()
+            If TabControl1.SelectedTab Is radio Then HideSelectedRadio()
         Catch ex As Exception
 
         End Try

@@ -20,6 +20,10 @@ Namespace Global.System.Data.SqlServerCe
             End Set
         End Property
 
+        Public Shadows Function BeginTransaction() As SqlCeTransaction
+            Return New SqlCeTransaction(MyBase.BeginTransaction())
+        End Function
+
     End Class
 
     Public Class SqlCeCommand
@@ -31,6 +35,42 @@ Namespace Global.System.Data.SqlServerCe
         Public Sub New(ByVal commandText As String, ByVal connection As SqlCeConnection)
             MyBase.New(commandText, connection)
         End Sub
+
+        Public Sub New(ByVal commandText As String, ByVal connection As SqlCeConnection, ByVal transaction As SqlCeTransaction)
+            MyBase.New(commandText, connection, transaction.Sqlite)
+        End Sub
+
+    End Class
+
+    ' Holds SQLite's own transaction, which has no constructor to inherit.
+    Public Class SqlCeTransaction
+        Inherits Common.DbTransaction
+
+        Friend ReadOnly Sqlite As Microsoft.Data.Sqlite.SqliteTransaction
+
+        Friend Sub New(ByVal transaction As Microsoft.Data.Sqlite.SqliteTransaction)
+            Sqlite = transaction
+        End Sub
+
+        Public Overrides Sub Commit()
+            Sqlite.Commit()
+        End Sub
+
+        Public Overrides Sub Rollback()
+            Sqlite.Rollback()
+        End Sub
+
+        Public Overrides ReadOnly Property IsolationLevel As IsolationLevel
+            Get
+                Return Sqlite.IsolationLevel
+            End Get
+        End Property
+
+        Protected Overrides ReadOnly Property DbConnection As Common.DbConnection
+            Get
+                Return Sqlite.Connection
+            End Get
+        End Property
 
     End Class
 

@@ -200,6 +200,27 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Update_AListWithABrokenLine_KeepsTheOldLists()
+        Seed()
+        Dim data As String = IO.Path.Combine(IO.Path.GetDirectoryName(Db), "channels.txt")
+        Dim given As String = IO.File.ReadAllText(data)
+        IO.File.WriteAllText(data, given & vbLf & "4;3")
+        Serve(True)
+        Dim form As frmSysaTor = Start()
+        Try
+            form.cnmnuUpdateTv.PerformClick()
+        Finally
+            IO.File.WriteAllText(data, given)
+        End Try
+        Assert.Equal({"Connection problem. Try again later"}, Seen)
+        form.Close()
+        form = Start()
+        Assert.Equal({"Norway/Fjord TV", "Peru/Andes"}, Channels(form.Tree1))
+        Assert.Equal({"Kenya/Nairobi FM", "Norway/Radio Bergen"}, Channels(form.Tree2))
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub Update_ForALockedSerial_RemakesTheLicenceAndEndsTheTrial()
         Dim form As frmSysaTor = Start()
         Dim locked As String = SerialNumber
