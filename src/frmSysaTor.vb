@@ -236,8 +236,8 @@ ReRan:
         sqlcmd.Parameters.AddWithValue("@TvName", Tree1.SelectedNode.Text)
         sqlAdptr.SelectCommand = sqlcmd
         sqlAdptr.Fill(dst, "tv")
-        Dim uril As New Uri(dst.Tables("tv").Rows(0).Item(3).ToString)
-        ie1.Url = uril
+        Dim url As New Uri(dst.Tables("tv").Rows(0).Item(3).ToString)
+        ie1.Url = url
         dst.Tables.Clear()
 
     End Sub
@@ -302,8 +302,8 @@ ReRan:
         sqlcmd.Parameters.AddWithValue("@RadioName", Tree2.SelectedNode.Text)
         sqlAdptr.SelectCommand = sqlcmd
         sqlAdptr.Fill(dst, "Radio")
-        Dim uril As New Uri(dst.Tables("Radio").Rows(0).Item(3).ToString)
-        ie1.Url = uril
+        Dim url As New Uri(dst.Tables("Radio").Rows(0).Item(3).ToString)
+        ie1.Url = url
         dst.Tables.Clear()
 
     End Sub
@@ -351,8 +351,8 @@ ReRan:
         sqlAdptr.SelectCommand = sqlcmd
         sqlAdptr.Fill(dst, "userchannel")
         Try
-            Dim uril As New Uri(dst.Tables("userchannel").Rows(0).Item(2).ToString)
-            ie1.Url = uril
+            Dim url As New Uri(dst.Tables("userchannel").Rows(0).Item(2).ToString)
+            ie1.Url = url
         Catch ex As Exception
             MessageBox.Show("Bad URL format")
         End Try
