@@ -529,15 +529,15 @@ ReRan:
         Dim BigStrArr() As String
         BigStrArr = Split(BigStr, "<br>")
 
-        Dim InStr As String = ""
-        Dim ReadTV As String = ""
+        Dim LineStr As String = ""
+        Dim RowStr As String = ""
 
         Dim i As Integer
         Dim j As Integer = 0
-        InStr = BigStrArr(0)
+        LineStr = BigStrArr(0)
 
 
-        If InStr = "seriallocked" Then
+        If LineStr = "seriallocked" Then
             LiceClear()
             SetRegTrialExpired()
             CheckLice()
@@ -560,19 +560,19 @@ ReRan:
         Dim sqltrans As SqlServerCe.SqlCeTransaction = sqlcon.BeginTransaction()
         Try
             For i = 0 To BigStrArr.Length - 1
-                InStr = BigStrArr(i)
-                If InStr = "Countries" Then
+                LineStr = BigStrArr(i)
+                If LineStr = "Countries" Then
                     j = i + 1
 
                     sqlcmd = New SqlServerCe.SqlCeCommand("DELETE FROM Countries", sqlcon, sqltrans)
                     sqlcmd.ExecuteNonQuery()
 
-                    While ReadTV <> "Tv"
-                        ReadTV = BigStrArr(j)
-                        If ReadTV = "Tv" Then
+                    While RowStr <> "Tv"
+                        RowStr = BigStrArr(j)
+                        If RowStr = "Tv" Then
                             Exit While
                         End If
-                        StrArr = Split(ReadTV, ";")
+                        StrArr = Split(RowStr, ";")
                         sqlcmd = New SqlServerCe.SqlCeCommand("INSERT INTO Countries (CountryID, CountryName) VALUES (@CountryID, @CountryName)", sqlcon, sqltrans)
                         sqlcmd.Parameters.AddWithValue("@CountryID", StrArr(0))
                         sqlcmd.Parameters.AddWithValue("@CountryName", StrArr(1))
@@ -584,19 +584,19 @@ ReRan:
 
                     i = j - 1
                 End If
-                If InStr = "Tv" Then
+                If LineStr = "Tv" Then
                     j = i + 1
 
                     sqlcmd = New SqlServerCe.SqlCeCommand("DELETE FROM tv", sqlcon, sqltrans)
                     sqlcmd.ExecuteNonQuery()
 
-                    While ReadTV <> "Radio"
+                    While RowStr <> "Radio"
 
-                        ReadTV = BigStrArr(j)
-                        If ReadTV = "Radio" Then
+                        RowStr = BigStrArr(j)
+                        If RowStr = "Radio" Then
                             Exit While
                         End If
-                        StrArr = Split(ReadTV, ";")
+                        StrArr = Split(RowStr, ";")
                         StrArr(3) = Replace(StrArr(3), "mms://", "http://")
                         sqlcmd = New SqlServerCe.SqlCeCommand("INSERT INTO tv (TvID, CountryID, TvName, TvURL) VALUES (@TvID, @CountryID, @TvName, @TvURL)", sqlcon, sqltrans)
                         sqlcmd.Parameters.AddWithValue("@TvID", StrArr(0))
@@ -610,19 +610,19 @@ ReRan:
 
                     i = j - 1
                 End If
-                If InStr = "Radio" Then
+                If LineStr = "Radio" Then
                     j = i + 1
 
                     sqlcmd = New SqlServerCe.SqlCeCommand("DELETE FROM radio", sqlcon, sqltrans)
                     sqlcmd.ExecuteNonQuery()
 
-                    While ReadTV <> "End"
+                    While RowStr <> "End"
 
-                        ReadTV = BigStrArr(j)
-                        If ReadTV = "End" Then
+                        RowStr = BigStrArr(j)
+                        If RowStr = "End" Then
                             Exit While
                         End If
-                        StrArr = Split(ReadTV, ";")
+                        StrArr = Split(RowStr, ";")
 
                         sqlcmd = New SqlServerCe.SqlCeCommand("INSERT INTO radio (RadioID, CountryID, RadioName, RadioURL) VALUES (@RadioID, @CountryID, @RadioName, @RadioURL)", sqlcon, sqltrans)
                         sqlcmd.Parameters.AddWithValue("@RadioID", StrArr(0))
