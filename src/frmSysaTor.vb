@@ -398,9 +398,7 @@ ReRan:
     Private Sub cnmnuDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cnmnuDelete.Click
         Dim Ans As MsgBoxResult = MsgBox("Delete '" & Tree3.SelectedNode.Text & "'?", MsgBoxStyle.YesNo)
         If Ans = MsgBoxResult.No Then Exit Sub
-        Dim sqlAdptr As New SqlServerCe.SqlCeDataAdapter
         Dim sqlcon As New SqlServerCe.SqlCeConnection
-        Dim dst As New DataSet
         Dim sqlcmd As New SqlServerCe.SqlCeCommand
         Dim sdsn As String = "Data Source = " & dbpath & "; Database Password=YOUR_DB_PASSWORD"
         sqlcon.ConnectionString = sdsn
@@ -454,9 +452,7 @@ ReRan:
     Private Sub HideSelectedTv()
 
         If Tree1.SelectedNode.Nodes.Count > 0 Then
-            Dim sqlAdptr As New SqlServerCe.SqlCeDataAdapter
             Dim sqlcon As New SqlServerCe.SqlCeConnection
-            Dim dst As New DataSet
             Dim sqlcmd As New SqlServerCe.SqlCeCommand
             Dim sdsn As String = "Data Source = " & dbpath & "; Database Password=YOUR_DB_PASSWORD"
             sqlcon.ConnectionString = sdsn
@@ -473,9 +469,7 @@ ReRan:
         End If
 
 
-        Dim sqlAdptr2 As New SqlServerCe.SqlCeDataAdapter
         Dim sqlcon2 As New SqlServerCe.SqlCeConnection
-        Dim dst2 As New DataSet
         Dim sqlcmd2 As New SqlServerCe.SqlCeCommand
         Dim sdsn2 As String = "Data Source = " & dbpath & "; Database Password=YOUR_DB_PASSWORD"
         sqlcon2.ConnectionString = sdsn2
@@ -492,9 +486,7 @@ ReRan:
 
     Private Sub ShowAllTv()
 
-        Dim sqlAdptr As New SqlServerCe.SqlCeDataAdapter
         Dim sqlcon As New SqlServerCe.SqlCeConnection
-        Dim dst As New DataSet
         Dim sqlcmd As New SqlServerCe.SqlCeCommand
         Dim sdsn As String = "Data Source = " & dbpath & "; Database Password=YOUR_DB_PASSWORD"
         sqlcon.ConnectionString = sdsn
@@ -545,9 +537,7 @@ ReRan:
         End If
 
 
-        Dim sqlAdptr As New SqlServerCe.SqlCeDataAdapter
         Dim sqlcon As New SqlServerCe.SqlCeConnection
-        Dim dst As New DataSet
         Dim sqlcmd As New SqlServerCe.SqlCeCommand
 
         Dim StrArr() As String
@@ -691,9 +681,7 @@ ReRan:
     Private Sub HideSelectedRadio()
 
         If Tree2.SelectedNode.Nodes.Count > 0 Then
-            Dim sqlAdptr As New SqlServerCe.SqlCeDataAdapter
             Dim sqlcon As New SqlServerCe.SqlCeConnection
-            Dim dst As New DataSet
             Dim sqlcmd As New SqlServerCe.SqlCeCommand
             Dim sdsn As String = "Data Source = " & dbpath & "; Database Password=YOUR_DB_PASSWORD"
             sqlcon.ConnectionString = sdsn
@@ -710,9 +698,7 @@ ReRan:
         End If
 
 
-        Dim sqlAdptr2 As New SqlServerCe.SqlCeDataAdapter
         Dim sqlcon2 As New SqlServerCe.SqlCeConnection
-        Dim dst2 As New DataSet
         Dim sqlcmd2 As New SqlServerCe.SqlCeCommand
         Dim sdsn2 As String = "Data Source = " & dbpath & "; Database Password=YOUR_DB_PASSWORD"
         sqlcon2.ConnectionString = sdsn2
